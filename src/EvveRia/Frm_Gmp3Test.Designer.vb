@@ -53,6 +53,8 @@ Partial Class Frm_Gmp3Test
         Me.Button3 = New System.Windows.Forms.Button()
         Me.Button4 = New System.Windows.Forms.Button()
         Me.Button5 = New System.Windows.Forms.Button()
+        Me.Button6 = New System.Windows.Forms.Button()
+        Me.Label2 = New System.Windows.Forms.Label()
         Me.Label3 = New System.Windows.Forms.Label()
         Me.Label4 = New System.Windows.Forms.Label()
         Me.Button7 = New System.Windows.Forms.Button()
@@ -420,6 +422,30 @@ Partial Class Frm_Gmp3Test
         Me.Button5.Text = "Z RAPORU"
         Me.Button5.UseVisualStyleBackColor = False
         '
+        'Label2
+        '
+        Me.Label2.BackColor = System.Drawing.Color.Black
+        Me.Label2.Font = New System.Drawing.Font("Tahoma", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(162, Byte))
+        Me.Label2.ForeColor = System.Drawing.Color.White
+        Me.Label2.Location = New System.Drawing.Point(220, 501)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(195, 23)
+        Me.Label2.TabIndex = 332
+        Me.Label2.Text = "RAPORLAR"
+        Me.Label2.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'Button6
+        '
+        Me.Button6.BackColor = System.Drawing.Color.Gray
+        Me.Button6.Font = New System.Drawing.Font("Tahoma", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(162, Byte))
+        Me.Button6.ForeColor = System.Drawing.Color.Silver
+        Me.Button6.Location = New System.Drawing.Point(220, 527)
+        Me.Button6.Name = "Button6"
+        Me.Button6.Size = New System.Drawing.Size(195, 40)
+        Me.Button6.TabIndex = 335
+        Me.Button6.Text = "GÜN SONU RAPORU"
+        Me.Button6.UseVisualStyleBackColor = False
+        '
         'Label3
         '
         Me.Label3.BackColor = System.Drawing.Color.Black
@@ -569,6 +595,8 @@ Partial Class Frm_Gmp3Test
         Me.Controls.Add(Me.Button7)
         Me.Controls.Add(Me.Label4)
         Me.Controls.Add(Me.Label3)
+        Me.Controls.Add(Me.Button6)
+        Me.Controls.Add(Me.Label2)
         Me.Controls.Add(Me.Button5)
         Me.Controls.Add(Me.Button4)
         Me.Controls.Add(Me.Button3)
@@ -650,5 +678,7 @@ Partial Class Frm_Gmp3Test
     Friend WithEvents Label7 As Label
     Friend WithEvents txt_kasiyersifre As TextBox
     Friend WithEvents Button11 As Button
+    Friend WithEvents Button6 As Button
+    Friend WithEvents Label2 As Label
 End Class
 End Namespace

@@ -253,14 +253,14 @@ Public Class Frm_Gmp3Test
         logla(__KodCalistir("rapor_z()"))
     End Sub
 
-    Private Sub Button6_Click(sender As Object, e As EventArgs)
+    Private Sub Button6_Click(sender As Object, e As EventArgs) Handles Button6.Click
         logla(__KodCalistir("rapor_gunsonu()"))
     End Sub
 
     Private Sub Button8_Click(sender As Object, e As EventArgs) Handles Button8.Click
         logla(Name & " BAĞLANTI YAPILIYOR")
         Application.DoEvents()
-        Dim sonuc As String = __KodCalistir("yazarkasayabagla(wss," & TextBox1.Text & ","",""",""")")
+        Dim sonuc As String = __KodCalistir("yazarkasayabagla(wss," & TextBox1.Text & ","""","""","""")")
         logla(sonuc.ToString)
         If sonuc = "Eşleşme sadece cihaz servis modundayken harici entegrasyon menüsünden tamamlanabilir." Then
             logla(Name & " BAĞLANTI KURULDU Eşleşme Zaten Yapılmış")
@@ -278,7 +278,7 @@ Public Class Frm_Gmp3Test
     Private Sub Button10_Click(sender As Object, e As EventArgs) Handles Button10.Click
         logla(Name & " BAĞLANTI YAPILIYOR")
         Application.DoEvents()
-        Dim sonuc As String = __KodCalistir("yazarkasayabagla(ws," & TextBox1.Text & ","",""",""")")
+        Dim sonuc As String = __KodCalistir("yazarkasayabagla(ws," & TextBox1.Text & ","""","""","""")")
         If sonuc = "Eşleşme sadece cihaz servis modundayken harici entegrasyon menüsünden tamamlanabilir." Then
             logla(Name & " BAĞLANTI KURULDU Eşleşme Zaten Yapılmış")
         ElseIf sonuc <> "0" Then

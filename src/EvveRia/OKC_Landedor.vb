@@ -178,6 +178,9 @@ Public Class OKC_Landedor
     Public Overrides Function _hatakodlari(hata As String) As String
         Return hata
     End Function
+    Public Overrides Function cekmeceac() As String
+        Return "YOK"
+    End Function
     Public Overrides Function getzno() As String
         Return zno
     End Function
@@ -405,6 +408,15 @@ Public Class OKC_Landedor
     Public Overrides Function evrak_sepetyazdir() As String
         Return _islem(JsonConvert.SerializeObject(evrak))
     End Function
+    Public Overrides Function evrak_satiriptal(satirno As String) As String
+        Return "YOK"
+    End Function
+    Public Overrides Function evrak_belgekapat() As String
+        Return "YOK"
+    End Function
+    Public Overrides Function evrak_satirsatiskdv(isim As String, barkod As String, miktar As String, kdv As String, tutar As String, tartilabilir As String, doviz As String) As String
+        Return "YOK"
+    End Function
 
     Public Overrides Function indirim_tutar(fiyat_oran As String) As String
         fiyat_oran = Val(fiyat_oran * 100)
@@ -420,6 +432,12 @@ Public Class OKC_Landedor
         sepetindirimtip = "DISCOUNT_BY_PERCENGE"
         Return "0"
     End Function
+    Public Overrides Function indirim_satir_yuzde(fiyat_oran As String, satirno As String) As String
+        Return "YOK"
+    End Function
+    Public Overrides Function indirim_satir_tutar(fiyat_oran As String, satirno As String) As String
+        Return "YOK"
+    End Function
     Public Overrides Function rapor_x() As String
         Return _islem(str_xraporu)
     End Function
@@ -428,6 +446,24 @@ Public Class OKC_Landedor
     End Function
     Public Overrides Function rapor_gunsonu(banka As String) As String
         Return _islem(str_gunsonu)
+    End Function
+    Public Overrides Function rapor_ekubelgeokumadonemsel(baslangictarih As String, bitistarih As String, tip As String) As String
+        Return "YOK"
+    End Function
+    Public Overrides Function rapor_ekubelgeokumazno(zno As String, fisno1 As String, fisno2 As String, tarih As String, tip As String) As String
+        Return "YOK"
+    End Function
+    Public Overrides Function rapor_ekubelgeokumafisno(zno As String, fisno As String, tip As String) As String
+        Return "YOK"
+    End Function
+    Public Overrides Function rapor_malibellekraporutarih(baslangictarih As String, bitistarih As String) As String
+        Return "YOK"
+    End Function
+    Public Overrides Function rapor_malibellekraporuz(zno1 As String, zno2 As String) As String
+        Return "YOK"
+    End Function
+    Public Overrides Function rapor_ekudetay() As String
+        Return "YOK"
     End Function
 
     Public Overrides Function odeme(odemetipi As String, taksit As String, banka_firma_id As String, tutar As String, doviz As String, mesaj1 As String, mesaj2 As String, mesaj3 As String) As String
@@ -465,6 +501,36 @@ Public Class OKC_Landedor
     Public Overrides Function odeme_yemekceki(tutar As String, firmaid As String, doviz As String, mesaj1 As String, mesaj2 As String, mesaj3 As String) As String
         Return odeme(firmaid, 0, firmaid, tutar, doviz, "", "", "")
     End Function
+    Public Overrides Function odeme_puan(tutar As String, doviz As String, mesaj1 As String, mesaj2 As String, mesaj3 As String) As String
+        Return "YOK"
+    End Function
+    Public Overrides Function odeme_mobil(tutar As String, doviz As String, mesaj1 As String, mesaj2 As String, mesaj3 As String) As String
+        Return "YOK"
+    End Function
+    Public Overrides Function odeme_giderpusulasi(tutar As String, doviz As String, mesaj1 As String, mesaj2 As String, mesaj3 As String) As String
+        Return "YOK"
+    End Function
+    Public Overrides Function odeme_carihesap(tutar As String, doviz As String, mesaj1 As String, mesaj2 As String, mesaj3 As String) As String
+        Return "YOK"
+    End Function
+    Public Overrides Function odeme_odemesiz(tutar As String, doviz As String, mesaj1 As String, mesaj2 As String, mesaj3 As String) As String
+        Return "YOK"
+    End Function
+    Public Overrides Function odeme_kapora(tutar As String, doviz As String, mesaj1 As String, mesaj2 As String, mesaj3 As String) As String
+        Return "YOK"
+    End Function
+    Public Overrides Function odeme_ikram(tutar As String, doviz As String, mesaj1 As String, mesaj2 As String, mesaj3 As String) As String
+        Return "YOK"
+    End Function
+    Public Overrides Function odeme_bankatransferi(tutar As String, doviz As String, mesaj1 As String, mesaj2 As String, mesaj3 As String) As String
+        Return "YOK"
+    End Function
+    Public Overrides Function odeme_hediyeceki(tutar As String, doviz As String, mesaj1 As String, mesaj2 As String, mesaj3 As String) As String
+        Return "YOK"
+    End Function
+    Public Overrides Function odeme_iptal(odemeno As String) As String
+        Return "YOK"
+    End Function
 
     Public Overrides Function programlama_kdvlistesi() As String
         Dim str As String
@@ -495,6 +561,33 @@ Public Class OKC_Landedor
         End Try
         logla(str)
         Return str
+    End Function
+    Public Overrides Function programlama_fislimityaz(limit As String) As String
+        Return "YOK"
+    End Function
+    Public Overrides Function programlama_fislimit() As String
+        Return "YOK"
+    End Function
+    Public Overrides Function programlama_fisbaslik() As String
+        Return "YOK"
+    End Function
+    Public Overrides Function programlama_fisbaslikyaz(satir1 As String, satir2 As String, satir3 As String, satir4 As String, satir5 As String, satir6 As String, satir7 As String, satir8 As String, satir9 As String, satir10 As String) As String
+        Return "YOK"
+    End Function
+    Public Overrides Function programlama_bankalistesi() As String
+        Return "YOK"
+    End Function
+    Public Overrides Function programlama_yemekcekilistesi() As String
+        Return "YOK"
+    End Function
+    Public Overrides Function programlama_departmanyaz(departman As String) As String
+        Return "YOK"
+    End Function
+    Public Overrides Function programlama_doviz(doviz As String) As String
+        Return "YOK"
+    End Function
+    Public Overrides Function programlama_dovizyaz(doviz As String, kod As String, kur As String, isim As String) As String
+        Return "YOK"
     End Function
     Public Overrides Function tip_tahsilat(isim As String, vdtcno As String, tutar As String, seri As String, sirano As String, tarih As String) As String
         evrak = New LandedorEvrak

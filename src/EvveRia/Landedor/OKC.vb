@@ -3,7 +3,8 @@ Imports System.Threading
 Imports Newtonsoft.Json
 
 Namespace EvveRia.Landedor
-Public Class OKC
+Public MustInherit Class OKC
+    Inherits AppHost.CommandBase
     ''' <summary>
     ''' One shared socket serves the whole application, so sends must not overlap and receives must
     ''' not overlap.

@@ -3,11 +3,11 @@ Imports System.Net.Sockets
 Imports System.Text
 Imports System.Threading
 
-Namespace AppHost
+Namespace EvveRia
 ''' <summary>
 ''' Ana sayfa
 ''' </summary>
-Public Class MainForm
+Public Class Frm_Ana
 
     Dim data As String = Nothing
     Dim bytes As Byte() = New Byte(1023) {}
@@ -60,7 +60,7 @@ Public Class MainForm
                     Continue Do
                 End If
 
-                nReturn = Program.DispatchCommand(data)
+                nReturn = __KodCalistir(data)
 
                 Dim msg As Byte() = System.Text.Encoding.UTF8.GetBytes(nReturn)
                 handler.Send(msg)
@@ -75,7 +75,7 @@ Public Class MainForm
 
 
     Private Sub Frm_Ana_Load(sender As Object, e As EventArgs) Handles Me.Load
-        Program.yazarkasa = New FiscalPrinterClient
+        yazarkasa = New OKC_Landedor
     End Sub
 End Class
 End Namespace
