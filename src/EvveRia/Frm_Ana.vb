@@ -49,7 +49,7 @@ Public Class Frm_Ana
                     End If
 
                     data += Encoding.UTF8.GetString(bytes, 0, bytesRec)
-                    If data.IndexOf("<EOF>") > -1 Then
+                    If data.IndexOf("irem") > -1 Then
                         complete = True
                         Exit While
                     End If

@@ -164,6 +164,12 @@ Public Class OKC_Landedor
         End If
     End Function
     Public Overrides Function yazarkasakapat(serino As String) As String
+        Try
+            ws.CloseAsync(WebSocketCloseStatus.NormalClosure, "", CancellationToken.None).Wait()
+        Catch ex As Exception
+            Debug.WriteLine(ex.StackTrace)
+        End Try
+        Return "0"
     End Function
     Public Overrides Function yazarkasabilgial() As String
         Try
@@ -385,7 +391,7 @@ Public Class OKC_Landedor
                     .departmentNo = departman
                     })
 
-
+                evrak.data = sepet
                 Dim str As String = JsonConvert.SerializeObject(evrak)
                 sonuc = _islem(str)
             Else
