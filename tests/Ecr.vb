@@ -70,8 +70,10 @@ Public MustInherit Class Ecr
         Bekle(Function()
                   SyncLock satirlar
                       For i = okunan To satirlar.Count - 1
-                          If satirlar(i).StartsWith("<< ") AndAlso JObject.Parse(satirlar(i).Substring(3))("type").ToString() = tip Then
-                              bulunan = JObject.Parse(satirlar(i).Substring(3))
+                          If Not satirlar(i).StartsWith("<< ") Then Continue For
+                          Dim mesaj = JObject.Parse(satirlar(i).Substring(3))
+                          If mesaj("type").ToString() = tip Then
+                              bulunan = mesaj
                               okunan = i + 1
                               Return True
                           End If

@@ -15,7 +15,6 @@ Imports System.Threading
 
 Module Program
     Class Belge
-        Public docType As String
         Public satirlar As New JsonArray
         Public indirimler As New JsonArray
         Public odenen As Double
@@ -123,11 +122,11 @@ Module Program
                     Return Yanit("success", oranlar)
                 Case "open_receipt", "batch_sale"
                     If acik IsNot Nothing Then Return Hata("Açık belge var")
-                    BelgeAc(Metin(data?("invoice")?("docType")))
+                    BelgeAc()
                     SatirEkle(data)
                     Return Yanit("success", "OK")
                 Case "add_item"
-                    If acik Is Nothing Then BelgeAc(Nothing)
+                    If acik Is Nothing Then BelgeAc()
                     SatirEkle(data)
                     Return Yanit("itemSuccess", "OK")
                 Case "payment"
@@ -160,10 +159,10 @@ Module Program
         End SyncLock
     End Function
 
-    Sub BelgeAc(docType As String)
+    Sub BelgeAc()
         fisNo += 1
         ejNo += 1
-        acik = New Belge With {.docType = docType, .no = fisNo}
+        acik = New Belge With {.no = fisNo}
     End Sub
 
     Sub SatirEkle(data As JsonNode)
