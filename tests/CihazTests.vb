@@ -65,7 +65,7 @@ Public Class CihazTests
         ' Lines of a receipt wait in the basket: nothing is sent, and the answer is empty.
         Assert.Equal("", __KodCalistir("evrak_satirsatis(ELMA,,1,1,12.25,0,0,0,949)"))
         Assert.Equal("", __KodCalistir("evrak_satirsatis(SU,,2,2,7.50,0,0,0,949)"))
-        Assert.Equal("19,75", __KodCalistir("evrak_aratoplam()"))
+        Assert.Equal("27,25", __KodCalistir("evrak_aratoplam()"))
         Assert.Equal("0", __KodCalistir("evrak_sepetyazdir()"))
         Dim satirlar = Alinan("batch_sale")("data")("item")
         Assert.Equal(2, satirlar.Count())
@@ -86,12 +86,16 @@ Public Class CihazTests
             ("tip_avansmakbuzu(MITATEC TEST,11111111111,100.50)", "ADVANCE_COLLECTION"),
             ("tip_yemekfisi()", "FOOD"),
             ("tip_kurumfaturatahsilat(123,456,20261215,100,FIRMA,0)", "INVOICE_CURRENT_COLLECTION"),
-            ("tip_tahsilat(MITATEC GRUP,11111111111,100,PRS,1234,15102024)", "INVOICE_CURRENT_COLLECTION")}
+            ("tip_tahsilat(MITATEC GRUP,11111111111,100.50,PRS,1234,15102024)", "INVOICE_CURRENT_COLLECTION")}
+        Dim fatura As Newtonsoft.Json.Linq.JToken = Nothing
         For Each belge In belgeler
             Assert.Equal("0", __KodCalistir(belge.Item1))
-            Assert.Equal(belge.Item2, Alinan("open_receipt")("data")("invoice")("docType").ToString())
+            fatura = Alinan("open_receipt")("data")("invoice")
+            Assert.Equal(belge.Item2, fatura("docType").ToString())
             Assert.Equal("0", __KodCalistir("evrak_belgeiptal()"))
         Next
+        ' tip_tahsilat's amount, like every other, is read with "." as the decimal mark.
+        Assert.Equal(10050, CInt(fatura("invoiceAmount")))
         Assert.Equal("0", __KodCalistir("tip_fatura(12345678901,PRS,1,20261215,949)"))
         ' Outside a basket each line goes to the register at once.
         Assert.Equal("0", __KodCalistir("evrak_satirsatis(KALEM,,2,3,5.00,0,0,0,949)"))

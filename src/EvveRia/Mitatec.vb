@@ -467,7 +467,7 @@ basla:
                 Donendeger = yazarkasa.tip_earsiv(parametreler(0), parametreler(1), parametreler(2), parametreler(3), parametreler(4))
 
             ElseIf fonksiyon = "tip_tahsilat" Then
-                Donendeger = yazarkasa.tip_tahsilat(parametreler(0), parametreler(1), parametreler(2), parametreler(3), parametreler(4), parametreler(5))
+                Donendeger = yazarkasa.tip_tahsilat(parametreler(0), parametreler(1), Replace(parametreler(2),".",","), parametreler(3), parametreler(4), parametreler(5))
 
             ElseIf fonksiyon = "tip_avansmakbuzu" Then
                 ' Amount fields have "." replaced with "," before the call; for example "12.50"

@@ -24,14 +24,14 @@ Public Class Belge
     Public Property invoice As DigerBelge
 
     ''' <summary>
-    ''' The total is in integer money units. Line prices are summed as given, with quantity not
-    ''' applied, and only receipt-level discounts are subtracted; payment discounts are ignored.
-    ''' Lines of 1000 and 2500 with a 500 discount give 3000. The result goes negative if discounts
+    ''' The total is in integer money units. Each line counts as price times quantity, and only
+    ''' receipt-level discounts are subtracted; payment discounts are ignored.
+    ''' Lines of 1000 and 2 x 2500 with a 500 discount give 5500. The result goes negative if discounts
     ''' exceed prices.
     ''' </summary>
     Public Function calculate() As Integer
         Try
-            Return item.Sum(Function(item) item.price) - receiptOps.Sum(Function(receiptOps) receiptOps.amount)
+            Return item.Sum(Function(item) item.price * item.quantity) - receiptOps.Sum(Function(receiptOps) receiptOps.amount)
         Catch ex As Exception
             ' Overflow or a null list lands here, so 0 can mean either an empty receipt or a
             ' failed sum.
