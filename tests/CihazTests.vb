@@ -11,7 +11,7 @@ Public Class CihazTests
         Baglan()
         Assert.Equal("0", __KodCalistir("yazarkasayabagla(seriport," & Adres & ",0,0,0000)"))
         Alinan("pair")
-        Using depo As New X509Store("Root", StoreLocation.LocalMachine)
+        Using depo As New X509Store("Root", StoreLocation.CurrentUser)
             depo.Open(OpenFlags.ReadWrite)
             Dim kurulan = depo.Certificates.Find(X509FindType.FindByThumbprint, KokParmakIzi, False)
             Assert.Equal(1, kurulan.Count)
@@ -64,12 +64,12 @@ Public Class CihazTests
         Assert.Equal("0", __KodCalistir("tip_fis()"))
         ' Lines of a receipt wait in the basket: nothing is sent, and the answer is empty.
         Assert.Equal("", __KodCalistir("evrak_satirsatis(ELMA,,1,1,12.25,0,0,0,949)"))
-        Assert.Equal("", __KodCalistir("evrak_satirsatis(SU,,2,2,7.50,0,0,0,949)"))
+        Assert.Equal("", __KodCalistir("evrak_satirsatis(MADEN SUYU,,2,2,7.50,0,0,0,949)"))
         Assert.Equal("27,25", __KodCalistir("evrak_aratoplam()"))
         Assert.Equal("0", __KodCalistir("evrak_sepetyazdir()"))
         Dim satirlar = Alinan("batch_sale")("data")("item")
         Assert.Equal(2, satirlar.Count())
-        Assert.Equal({"ELMA", "SU"}, satirlar.Select(Function(s) s("name").ToString()))
+        Assert.Equal({"ELMA", "MADEN SUYU"}, satirlar.Select(Function(s) s("name").ToString()))
         Assert.Equal({1225, 750}, satirlar.Select(Function(s) CInt(s("price"))))
         Assert.Equal({1, 10}, satirlar.Select(Function(s) CInt(s("vat"))))
         Assert.Equal(2.0, CDbl(satirlar(1)("quantity")))
@@ -133,6 +133,9 @@ Public Class CihazTests
         Dim indirimler = Alinan("batch_sale")("data")("receiptOps")
         Assert.Equal("DISCOUNT_BY_AMOUNT", indirimler(0)("operationType").ToString())
         Assert.Equal({1050, 5}, indirimler.Select(Function(i) CInt(i("amount"))))
+        ' The discount set last rides on the payment too.
+        Assert.Equal("0", __KodCalistir("odeme_nakit(89.50,949,m1,m2,m3)"))
+        Assert.Equal(5, CInt(Alinan("payment")("data")("payments")(0)("receiptOps")(0)("amount")))
     End Sub
 
     <Fact>

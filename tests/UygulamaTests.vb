@@ -7,7 +7,8 @@ Public Class UygulamaTests
 
     <Fact>
     Sub KomutServisi()
-        Dim servis = Process.Start(New ProcessStartInfo("mono", "App.exe gmp3") With {.WorkingDirectory = Application.StartupPath, .UseShellExecute = False})
+        ' Started from another folder, as another program would start it.
+        Dim servis = Process.Start(New ProcessStartInfo("mono", """" & IO.Path.Combine(Application.StartupPath, "App.exe") & """ gmp3") With {.WorkingDirectory = IO.Path.GetTempPath(), .UseShellExecute = False})
         Try
             Assert.True(Bekle(Function()
                                   Try
@@ -18,6 +19,11 @@ Public Class UygulamaTests
                                       Return False
                                   End Try
                               End Function), "the service did not listen on 11000")
+            ' A client that drops its connection mid-request does not stop the service.
+            Dim kopan As New Net.Sockets.TcpClient("127.0.0.1", 11000)
+            kopan.GetStream().Write(Text.Encoding.UTF8.GetBytes("tip_fis("), 0, 8)
+            kopan.Client.LingerState = New Net.Sockets.LingerOption(True, 0)
+            kopan.Client.Close()
             ' A request the service never sees the end of would wait for ever: each gets 20 seconds.
             Dim gonder = Function(komut As String)
                              Dim yanit = Task.Run(Function() __KodCalistir11000(komut))
@@ -51,6 +57,8 @@ Public Class UygulamaTests
             Assert.Equal("12,50", ekran.Controls("txt_tutarodeme").Text)
             dugme("btn_nakit").PerformClick()
             Assert.Equal(1250, CInt(Alinan("payment")("data")("payments")(0)("price")))
+            dugme("btn_avans").PerformClick()
+            Assert.Equal(1250, CInt(Alinan("open_receipt")("data")("invoice")("invoiceAmount")))
         End Using
     End Sub
 End Class

@@ -48,7 +48,7 @@ Public Class FiscalPrinterClient
 
                     Dim cert_root As String = okcresult.rootCAPEM.ToString.Replace(StringTable.Text229, StringTable.Text004).Replace(StringTable.Text230, StringTable.Text004).Replace(StringTable.Text231, StringTable.Text004).Replace(StringTable.Text120, StringTable.Text004).Replace(StringTable.Text232, StringTable.Text004)
                     Dim rootcert As New System.Security.Cryptography.X509Certificates.X509Certificate2(System.Convert.FromBase64String(cert_root))
-                    Dim certStore As New System.Security.Cryptography.X509Certificates.X509Store(StringTable.Text233, System.Security.Cryptography.X509Certificates.StoreLocation.LocalMachine)
+                    Dim certStore As New System.Security.Cryptography.X509Certificates.X509Store(StringTable.Text233, System.Security.Cryptography.X509Certificates.StoreLocation.CurrentUser)
                     certStore.Open(System.Security.Cryptography.X509Certificates.OpenFlags.ReadWrite)
                     Dim cearray2 = certStore.Certificates
                     Dim cearray As System.Security.Cryptography.X509Certificates.X509Certificate2Collection = certStore.Certificates.Find(System.Security.Cryptography.X509Certificates.X509FindType.FindBySubjectName, StringTable.Text234, False)
@@ -113,8 +113,13 @@ Public Class FiscalPrinterClient
         Dim buffer() As Byte
         Try
             buffer = New Byte(4096) {}
-            ws.ReceiveAsync(New System.ArraySegment(Of Byte)(buffer), System.Threading.CancellationToken.None).Wait()
-            sonuc = JsonConvert.DeserializeObject(Of Landedor.Response)(System.Text.Encoding.UTF8.GetString(buffer))
+            Dim gelen As New System.IO.MemoryStream
+            Dim alinan As WebSocketReceiveResult
+            Do
+                alinan = ws.ReceiveAsync(New System.ArraySegment(Of Byte)(buffer), System.Threading.CancellationToken.None).Result
+                gelen.Write(buffer, 0, alinan.Count)
+            Loop Until alinan.EndOfMessage
+            sonuc = JsonConvert.DeserializeObject(Of Landedor.Response)(System.Text.Encoding.UTF8.GetString(gelen.ToArray()))
         Catch ex As Exception
             sonuc = Nothing
         End Try
@@ -124,7 +129,7 @@ Public Class FiscalPrinterClient
             If ws.State <> WebSocketState.Open Then
                 Program.ShowStatusAsync(StringTable.Text277 & ws.State.ToString)
             Else
-                Program.ShowStatusAsync(StringTable.Text278 & sonuc.ToString)
+                Program.ShowStatusAsync(StringTable.Text278 & sonuc?.ToString)
             End If
         End Try
 
@@ -135,7 +140,7 @@ Public Class FiscalPrinterClient
         If str_command = StringTable.Text240 Then
             ServicePointManager.SecurityProtocol = SecurityProtocolType.SystemDefault
             ws = New ClientWebSocket()
-            ws.Options.KeepAliveInterval = TimeSpan.MinValue
+            ws.Options.KeepAliveInterval = TimeSpan.Zero
             Dim url As New System.Uri(surl)
             ws.ConnectAsync(url, CancellationToken.None).Wait()
             Return StringTable.Text029
@@ -155,7 +160,7 @@ Public Class FiscalPrinterClient
                     Function(ByVal sender As Object,
                              ByVal certificate As System.Security.Cryptography.X509Certificates.X509Certificate,
                              ByVal chain As System.Security.Cryptography.X509Certificates.X509Chain,
-                             ByVal sslPolicyErrors As System.Net.Security.SslPolicyErrors) True
+                             ByVal sslPolicyErrors As System.Net.Security.SslPolicyErrors) sslPolicyErrors = System.Net.Security.SslPolicyErrors.None
                 Dim url As New System.Uri(surl)
                 Try
                     ws.ConnectAsync(url, CancellationToken.None).Wait()
@@ -469,7 +474,7 @@ Public Class FiscalPrinterClient
         evrak.type = StringTable.Text264
         sepet = New Landedor.Evrak.Belge
         sepet.item = Nothing
-        If sepetindirimfiyatoran > 0 And sepetindirimtip = StringTable.Text004 Then 'indirim toplamla alakalı
+        If sepetindirimfiyatoran > 0 And sepetindirimtip <> StringTable.Text004 Then 'indirim toplamla alakalı
             sepet.receiptOps.Add(New Landedor.Evrak.Indirim With {.operationType = sepetindirimtip, .amount = sepetindirimfiyatoran})
         End If
 
@@ -511,6 +516,7 @@ Public Class FiscalPrinterClient
             deger = StringTable.Text268 & kdvs
             Program.ShowStatusAsync(deger)
         Catch ex As Exception
+            deger = ex.Message
             Program.ShowStatusAsync(deger)
             Return deger
         End Try
@@ -522,13 +528,13 @@ Public Class FiscalPrinterClient
         Dim i As Integer = 0
         Try
             Dim okcresult As Object = JsonConvert.DeserializeObject(Of Landedor.DepartmanGenel)(departmanlar)
-            Dim _deplist As List(Of Landedor.Departman) = okcresult.content
+            Dim _deplist As List(Of Landedor.Departman) = okcresult.data
             For i = 0 To _deplist.Count - 1
                 Program.deps = _deplist
                 sonuc &= Program.deps(i).id & StringTable.Text235 & Program.deps(i).tax & StringTable.Text235 & Program.deps(i).name & StringTable.Text235 & Program.deps(i).priceLimit & StringTable.Text271
             Next
         Catch ex As Exception
-
+            sonuc = departmanlar
         End Try
         Program.ShowStatusAsync(sonuc)
         Return sonuc

@@ -140,7 +140,7 @@ Module Program
         Array.Reverse(tmp)
 
 
-        Return 0
+        Return crc
 
     End Function
     Public Function ComputeLrc(ByVal buf() As Byte, ByVal len As Integer, ByVal pos As Byte) As Byte
@@ -223,10 +223,10 @@ Module Program
         If Object.Equals(str, StringTable.Text004) Then
             isValid = False
         ElseIf Integer.TryParse(str, sonuc) Then
-            If port < 1024 OrElse port > 65335 Then
-                isValid = True
-            Else
+            If port < 1024 OrElse port > 65535 Then
                 isValid = False
+            Else
+                isValid = True
             End If
 
         Else
@@ -285,6 +285,7 @@ Module Program
         Return result
     End Function
     Public Function DispatchCommand(ByVal request As String) As String
+        Dim yenidendenendi As Boolean = False
 detry:
 
         Dim result As String = StringTable.Text004
@@ -482,6 +483,11 @@ detry:
 
             Return result
         Catch nullEx As NullReferenceException
+            If yenidendenendi Then
+                ShowStatusAsync(StringTable.Text222 & nullEx.Message)
+                Return nullEx.Message
+            End If
+            yenidendenendi = True
             yazarkasa.Compose(okcbaglanti_serino)
             yazarkasa.Compose(okcbaglanti_tip, okcbaglanti_adres, okcbaglanti_serino, 0, yoneticisifre)
 

@@ -11,7 +11,7 @@ Public Class Frm_Ana
 
     Dim data As String = Nothing
     Dim bytes As Byte() = New Byte(1023) {}
-    Dim localEndPoint As IPEndPoint = New IPEndPoint(IPAddress.Any, 11000)
+    Dim localEndPoint As IPEndPoint = New IPEndPoint(IPAddress.Loopback, 11000)
     Dim listener As Socket = New Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
     Private Sub Frm_Ana_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
         End
@@ -40,6 +40,7 @@ Public Class Frm_Ana
             Do
 
                 Dim handler As Socket = listener.Accept()
+                Try
                 data = Nothing
                 Dim complete As Boolean = False
                 While 1
@@ -67,6 +68,10 @@ Public Class Frm_Ana
                 handler.Shutdown(SocketShutdown.Both)
                 handler.Close()
                 GC.Collect()
+                Catch ex As Exception
+                ' One client's failure ends its own request only.
+                handler.Close()
+                End Try
             Loop
         Catch ex As Exception
             Return ex.Message

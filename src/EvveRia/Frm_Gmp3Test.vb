@@ -201,11 +201,11 @@ Public Class Frm_Gmp3Test
     End Sub
 
     Private Sub btn_avans_Click(sender As Object, e As EventArgs) Handles btn_avans.Click
-        logla(__KodCalistir("tip_avansmakbuzu(MITATEC TEST,11111111111," & txt_tutarodeme.Text & ")"))
+        logla(__KodCalistir("tip_avansmakbuzu(MITATEC TEST,11111111111," & Replace(txt_tutarodeme.Text, ",", ".") & ")"))
     End Sub
 
     Private Sub btn_tahsilat_Click(sender As Object, e As EventArgs)
-        logla(__KodCalistir("tip_tahsilat(MITATEC GRUP,11111111111," & txt_tutarodeme.Text & ",PRS,1234,15102024)"))
+        logla(__KodCalistir("tip_tahsilat(MITATEC GRUP,11111111111," & Replace(txt_tutarodeme.Text, ",", ".") & ",PRS,1234,15102024)"))
     End Sub
 
     Private Sub btn_acikhesap_Click(sender As Object, e As EventArgs)

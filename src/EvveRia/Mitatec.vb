@@ -76,7 +76,7 @@ Public Module Mitatec
                      ' The file name comes from the hour, so each hour gets its own file.
                      ' InvariantCulture keeps the name independent of the Windows regional
                      ' settings.
-                     My.Computer.FileSystem.WriteAllText("log\" & Now().ToString("yyyy_MM_dd_HH", System.Globalization.CultureInfo.InvariantCulture) & ".log", DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss") & " " & mesaj & vbNewLine, True)
+                     My.Computer.FileSystem.WriteAllText(Application.StartupPath & "\log\" & Now().ToString("yyyy_MM_dd_HH", System.Globalization.CultureInfo.InvariantCulture) & ".log", DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss") & " " & mesaj & vbNewLine, True)
                  End SyncLock
 
 
@@ -181,7 +181,7 @@ Public Module Mitatec
 
         Dim returnBytes As Byte() = System.BitConverter.GetBytes(uaCrc16)
         Array.Reverse(returnBytes)
-        Return 0
+        Return uaCrc16
     End Function
     ''' <summary>
     ''' Returns the two's complement of the byte sum mod 256, so the message bytes plus the LRC add
@@ -234,7 +234,7 @@ Public Module Mitatec
     ''' </summary>
     Public Function GetByteArrayISO_8859_9(ByVal value As String) As Byte()
         If Not Equals(value, Nothing) AndAlso Not Equals(value, "") Then
-            Dim iso8859 = System.Text.Encoding.GetEncoding("ISO_8859_9")
+            Dim iso8859 = System.Text.Encoding.GetEncoding("ISO-8859-9")
             Dim utf8 = System.Text.Encoding.UTF8
             Dim unicodeBytes = utf8.GetBytes(value)
             Dim asciiBytes = System.Text.Encoding.Convert(utf8, iso8859, unicodeBytes)
@@ -255,7 +255,7 @@ Public Module Mitatec
             msg = msg.Replace(" ", "")
 
             If msg.Length Mod 2 <> 0 Then
-                msg = msg & " "
+                msg = "0" & msg
             End If
 
             Dim data(msg.Length / 2 - 1) As Byte
@@ -311,10 +311,10 @@ Public Module Mitatec
 
             Else
 
-                If port < 1024 OrElse port > 65335 Then
-                    result = True
-                Else
+                If port < 1024 OrElse port > 65535 Then
                     result = False
+                Else
+                    result = True
 
                 End If
 
@@ -404,7 +404,7 @@ Public Module Mitatec
     ''' text. Failures come back as message text, not as exceptions.
     ''' </summary>
     Public Function __KodCalistir(kod As String) As String
-
+        Dim yenidendenendi As Boolean = False
 ' The catch blocks jump back here after reconnecting to retry the same command.
 basla:
         logla("OKC Islem ==> " & kod)
@@ -616,6 +616,12 @@ basla:
             Return Donendeger
 
         Catch ex1 As NullReferenceException
+            ' A null reference that outlasts one reconnect is returned as text.
+            If yenidendenendi Then
+                logla("OKC Sonuc==> " & ex1.Message)
+                Return ex1.Message
+            End If
+            yenidendenendi = True
             yazarkasa.yazarkasakapat(okcbaglanti_serino)
             yazarkasa.yazarkasabagla(okcbaglanti_tip, okcbaglanti_adres, okcbaglanti_serino, 0, yoneticisifre)
             GoTo basla

@@ -31,7 +31,7 @@ Public Class OKC_Landedor
         zno = 0
         sonuc = Nothing
 
-        islemim = islemim.Replace(vbCrLf, "").Replace(" ", "")
+        islemim = islemim.Replace(vbCrLf, "")
         Try
             ws.SendAsync(New ArraySegment(Of Byte)(Encoding.UTF8.GetBytes(islemim)),
     WebSocketMessageType.Text, True,
@@ -61,7 +61,7 @@ Public Class OKC_Landedor
                     base64 = base64.Replace(vbCr, "")
                     base64 = base64.Replace(vbLf, "")
                     Dim rootCertificate As New X509Certificate2(Convert.FromBase64String(base64))
-                    Dim store As New X509Store("Root", StoreLocation.LocalMachine)
+                    Dim store As New X509Store("Root", StoreLocation.CurrentUser)
                     store.Open(OpenFlags.ReadWrite)
                     Dim isCertInstalled = store.Certificates
                     Dim installedCerts = store.Certificates.Find(X509FindType.FindBySubjectName, "eData ECR Root CA", False)
@@ -78,7 +78,6 @@ Public Class OKC_Landedor
                 Dim j As JArray = sonuc.data
                 Dim str As String = j.ToString
                 str = str.Replace(vbCrLf, "")
-                str = str.Replace(" ", "")
                 Dim sc As Response_Kasiyer() = JsonConvert.DeserializeObject(Of Response_Kasiyer())(str)
                 Dim sonuckasiyer As String = IIf(sonuc.status = "success", "0", sonuc.status.ToString) & "~"
                 For Each ks As Response_Kasiyer In sc
@@ -138,6 +137,7 @@ Public Class OKC_Landedor
                 Return str
             Catch ex As Exception
                 Debug.WriteLine(ex.StackTrace)
+                Return ex.Message
             End Try
             Return "0"
         Else
@@ -147,7 +147,7 @@ Public Class OKC_Landedor
                     ws = New ClientWebSocket()
                     ServicePointManager.ServerCertificateValidationCallback =
                     Function(sender, certificate, chain, sslPolicyErrors)
-                        Return True
+                        Return sslPolicyErrors = System.Net.Security.SslPolicyErrors.None
                     End Function
 
                     Dim uri As Uri = New Uri(adres)
@@ -478,7 +478,7 @@ Public Class OKC_Landedor
         evrak.type = "payment"
         sepet = New Belge
         sepet.item = Nothing
-        If sepetindirimfiyatoran > 0 And sepetindirimtip = "" Then
+        If sepetindirimfiyatoran > 0 And sepetindirimtip <> "" Then
             sepet.receiptOps.Add(New Indirim With {.operationType = sepetindirimtip, .amount = sepetindirimfiyatoran})
         End If
         sepet.payments.Add(New Odeme() With {
@@ -545,6 +545,7 @@ Public Class OKC_Landedor
             str = "KDV Listesi" & "--" & kdvlistesi
             logla(str)
         Catch ex As Exception
+            str = ex.Message
             logla(str)
             Return str
         End Try
@@ -564,6 +565,7 @@ Public Class OKC_Landedor
                 str += deps(i).id & "|" & deps(i).tax & "|" & deps(i).name & "|" & deps(i).priceLimit & "|0" & "~"
             Next
         Catch ex As Exception
+            str = depstr
         End Try
         logla(str)
         Return str
@@ -625,9 +627,14 @@ Public Class OKC_Landedor
         Dim ex1 As Exception
         Try
             result = New Byte(4096) {}
-            ws.ReceiveAsync(New ArraySegment(Of Byte)(result),
-        Nothing).Wait()
-            sonuc = JsonConvert.DeserializeObject(Of Response)(Encoding.UTF8.GetString(result))
+            Dim gelen As New MemoryStream
+            Dim alinan As WebSocketReceiveResult
+            Do
+                alinan = ws.ReceiveAsync(New ArraySegment(Of Byte)(result),
+        Nothing).Result
+                gelen.Write(result, 0, alinan.Count)
+            Loop Until alinan.EndOfMessage
+            sonuc = JsonConvert.DeserializeObject(Of Response)(Encoding.UTF8.GetString(gelen.ToArray()))
 
         Catch ex As Exception
             ex1 = ex
@@ -639,7 +646,7 @@ Public Class OKC_Landedor
             If ws.State <> WebSocketState.Open Then
                 logla("Hata : " & "Bağlantı Durumu" & ws.State.ToString)
             Else
-                logla("Hata : " & sonuc.ToString)
+                logla("Hata : " & ex1?.Message)
             End If
         End Try
 

@@ -36,14 +36,14 @@ Public MustInherit Class OKC
     ''' </summary>
     Public Shared str_tip_earsiv As String = "invoice"": {""docType"": ""INVOICE_E_ARCHIVE"", ""serialNo"": ""INV123"", ""invoiceOrderNo"": ""INVORD123"",""nationalId"": ""12345678901"",""taxId"": ""9876543210"",""invoiceAmount"": 10000,""company"": ""Örnek Şirket A.Ş."",""subscriberNo"": ""SUB123"",""invoiceDateTime"": ""2025-09-12T03:25:00Z""}"
     Public Shared str_departmanal As String = "{""type"":""get_departments""}"
-    Public Shared str_departmanekle As String = "{ ""type"": ""add_department"", ""data"": ""{ ""name"": ""İçecek"", ""price"": 1000, ""priceLimit"": 1500, ""quantityUnit"": 0, ""tax"": 10, ""knvTax"": 0, ""knvActive"": false, ""knvIncludeInPrice"": false }""}"
+    Public Shared str_departmanekle As String = "{ ""type"": ""add_department"", ""data"": { ""name"": ""İçecek"", ""price"": 1000, ""priceLimit"": 1500, ""quantityUnit"": 0, ""tax"": 10, ""knvTax"": 0, ""knvActive"": false, ""knvIncludeInPrice"": false }}"
     ''' <summary>
     ''' Here data is the bare department id, not an object.
     ''' </summary>
     Public Shared str_departmansil As String = "{ ""type"": ""remove_department"", ""data"": 1}"
     Public Shared str_kdval As String = "{""type"":""get_vats""}"
-    Public Shared str_satirsil As String = "{ ""type"": ""remove_item"", ""data"": ""{ ""items"": [ ""{ ""departmentNo"": 1, ""pluNo"": 12345, ""barcode"": ""6789012345678"" ] }""}"
-    Public Shared str_satirsatis As String = "{ ""type"": ""add_item"", ""data"": ""{ ""item"": [ ""{ ""departmentNo"": 1, ""vat"": 20, ""pluNo"": 12345, ""barcode"": ""6789012345678"", ""price"": 1000, ""name"": ""Ürün Adı"", ""quantityUnit"": 0, ""quantity"": 2, ""itemOps"": [ ""{ ""type"": ""DISCOUNT_BY_PERCENT"", ""percent"": 10 }"" ] }"" ] }""}"
+    Public Shared str_satirsil As String = "{ ""type"": ""remove_item"", ""data"": { ""items"": [ { ""departmentNo"": 1, ""pluNo"": 12345, ""barcode"": ""6789012345678"" } ] }}"
+    Public Shared str_satirsatis As String = "{ ""type"": ""add_item"", ""data"": { ""item"": [ { ""departmentNo"": 1, ""vat"": 20, ""pluNo"": 12345, ""barcode"": ""6789012345678"", ""price"": 1000, ""name"": ""Ürün Adı"", ""quantityUnit"": 0, ""quantity"": 2, ""itemOps"": [ { ""type"": ""DISCOUNT_BY_PERCENT"", ""percent"": 10 } ] } ] }}"
     'satirlar
     Public Shared satirs As New Evrak.Satir
 
