@@ -75,7 +75,7 @@ Public Class FiscalPrinterClient
                 Try
                     Dim okcresult = JsonConvert.DeserializeObject(Of Landedor.Response_Data)(data_okclist)
                     If okcresult.status.ToString <> StringTable.Text236 Then
-                        Extract()
+                        evrak_belgeiptal()
                     End If
                 Catch ex As Exception
                     Return ex.Message
@@ -87,7 +87,7 @@ Public Class FiscalPrinterClient
                     Dim okcresult = JsonConvert.DeserializeObject(Of Landedor.Response_Data)(data_okclist)
                     If okcresult.status.ToString <> StringTable.Text236 Then
                         MsgBox(StringTable.Text237)
-                        Extract()
+                        evrak_belgeiptal()
                     End If
                 Catch ex As Exception
                     Return ex.StackTrace
@@ -136,7 +136,7 @@ Public Class FiscalPrinterClient
     End Function
 
 
-    Public Overloads Overrides Function Compose(ByVal str_command As String, ByVal surl As String, ByVal ssid As String, ByVal spass As String, ByVal sparam As String) As String
+    Public Overrides Function yazarkasabagla(ByVal str_command As String, ByVal surl As String, ByVal ssid As String, ByVal spass As String, ByVal sparam As String) As String
         If str_command = StringTable.Text240 Then
             ServicePointManager.SecurityProtocol = SecurityProtocolType.SystemDefault
             ws = New ClientWebSocket()
@@ -176,38 +176,38 @@ Public Class FiscalPrinterClient
             End Try
         End If
     End Function
-    Public Overloads Overrides Function Compose(ByVal str As String) As String
+    Public Overrides Function yazarkasakapat(ByVal str As String) As String
 
     End Function
 
-    Public Overloads Overrides Function Compose() As String
+    Public Overrides Function yazarkasabilgial() As String
         Try
             ListCashiers()
             System.Windows.Forms.Application.DoEvents()
             GC.Collect()
 
-            Return Store()
+            Return programlama_departmanlistesi()
         Catch ex As Exception
             Return ex.Message
         End Try
 
     End Function
 
-    Public Overloads Overrides Function Render(ByVal zdr As String) As String
+    Public Overrides Function _hatakodlari(ByVal zdr As String) As String
         Return zdr
     End Function
 
-    Public Overloads Overrides Function Translate() As String
+    Public Overrides Function getzno() As String
         Return zno
     End Function
 
-    Public Overloads Overrides Function Encode() As String
+    Public Overrides Function getfisno() As String
         Return fisno
     End Function
-    Public Overloads Overrides Function Compose(ByVal hizmet As String, ByVal aciklama As String, ByVal fiyat As String) As String
+    Public Overrides Function fiskopyasi(ByVal hizmet As String, ByVal aciklama As String, ByVal fiyat As String) As String
         Return StringTable.Text243
     End Function
-    Public Overloads Overrides Function Compose(ByVal xadet As String, ByVal xaciklama As String) As String
+    Public Overrides Function kasiyerlogin(ByVal xadet As String, ByVal xaciklama As String) As String
         Dim str As String = ListCashiers()
         str = str.Split({StringTable.Text119}, StringSplitOptions.None)(1)
         Dim kasiyer As String
@@ -223,16 +223,16 @@ Public Class FiscalPrinterClient
         Return SendRequest(Landedor.OKC.str_kasiyerlisteal)
     End Function
 
-    Public Overloads Overrides Function Decode() As String
+    Public Overrides Function kasiyerlogout() As String
         Return StringTable.Text029
     End Function
-    Public Overloads Overrides Function Translate(ByVal ssid As String) As String
+    Public Overrides Function okcmesaj(ByVal ssid As String) As String
         Return StringTable.Text029
     End Function
-    Public Overloads Overrides Function Format() As String
+    Public Overrides Function okcmesaj_persampos() As String
         Return StringTable.Text029
     End Function
-    Public Overloads Overrides Function Validate() As String
+    Public Overrides Function tip_fis() As String
         evrak = New Landedor.Evrak.LandedorEvrak
         evrak.type = StringTable.Text247
         evrak.type = StringTable.Text248
@@ -240,11 +240,11 @@ Public Class FiscalPrinterClient
         evrak.data = sepet
         Return StringTable.Text029
     End Function
-    Public Overloads Overrides Function Compose(ByVal belgeno As String, ByVal okcno As String, ByVal sdf As String, ByVal vergino As String) As String
+    Public Overrides Function tip_irsaliye(ByVal belgeno As String, ByVal okcno As String, ByVal sdf As String, ByVal vergino As String) As String
         Return StringTable.Text243
     End Function
 
-    Public Overloads Overrides Function Render(ByVal belgeno As String, ByVal okcno As String, ByVal hesapno As String, ByVal vergino As String, ByVal saldf As String) As String
+    Public Overrides Function tip_fatura(ByVal belgeno As String, ByVal okcno As String, ByVal hesapno As String, ByVal vergino As String, ByVal saldf As String) As String
         evrak = New Landedor.Evrak.LandedorEvrak
         evrak.type = StringTable.Text247
 
@@ -267,7 +267,7 @@ Public Class FiscalPrinterClient
         Return result
     End Function
 
-    Public Overloads Overrides Function Translate(ByVal belgeno As String, ByVal okcno As String, ByVal hesapno As String, ByVal vergino As String, ByVal faturano As String) As String
+    Public Overrides Function tip_efatura(ByVal belgeno As String, ByVal okcno As String, ByVal hesapno As String, ByVal vergino As String, ByVal faturano As String) As String
         evrak = New Landedor.Evrak.LandedorEvrak
         evrak.type = StringTable.Text247
 
@@ -291,7 +291,7 @@ Public Class FiscalPrinterClient
         Dim result As String = SendRequest(JsonConvert.SerializeObject(evrak))
         Return result
     End Function
-    Public Overloads Overrides Function Encode(ByVal belgeno As String, ByVal okcno As String, ByVal hesapno As String, ByVal vergino As String, ByVal faturano As String) As String
+    Public Overrides Function tip_earsiv(ByVal belgeno As String, ByVal okcno As String, ByVal hesapno As String, ByVal vergino As String, ByVal faturano As String) As String
         evrak = New Landedor.Evrak.LandedorEvrak
         evrak.type = StringTable.Text247
 
@@ -315,7 +315,7 @@ Public Class FiscalPrinterClient
         Dim result As String = SendRequest(JsonConvert.SerializeObject(evrak))
         Return result
     End Function
-    Public Overloads Overrides Function Render(ByVal okcno As String, ByVal belgeno As String, ByVal saldf As String) As String
+    Public Overrides Function tip_avansmakbuzu(ByVal okcno As String, ByVal belgeno As String, ByVal saldf As String) As String
         evrak = New Landedor.Evrak.LandedorEvrak
         evrak.type = StringTable.Text247
 
@@ -336,7 +336,7 @@ Public Class FiscalPrinterClient
         Dim result As String = SendRequest(JsonConvert.SerializeObject(evrak))
         Return result
     End Function
-    Public Overloads Overrides Function Render(ByVal belgeno As String, ByVal vergino As String) As String
+    Public Overrides Function tip_otopark(ByVal belgeno As String, ByVal vergino As String) As String
         evrak = New Landedor.Evrak.LandedorEvrak
         evrak.type = StringTable.Text247
 
@@ -349,16 +349,16 @@ Public Class FiscalPrinterClient
         Dim result As String = SendRequest(JsonConvert.SerializeObject(evrak))
         Return result
     End Function
-    Public Overloads Overrides Function Normalize() As String
+    Public Overrides Function tip_giderpusulasi() As String
         Return StringTable.Text243
     End Function
-    Public Overloads Overrides Function Encode(ByVal belgeno As String) As String
+    Public Overrides Function tip_kasagiris(ByVal belgeno As String) As String
         Return StringTable.Text243
     End Function
-    Public Overloads Overrides Function Decode(ByVal belgeno As String) As String
+    Public Overrides Function tip_kasacikis(ByVal belgeno As String) As String
         Return StringTable.Text243
     End Function
-    Public Overloads Overrides Function Convert() As String
+    Public Overrides Function tip_yemekfisi() As String
         evrak = New Landedor.Evrak.LandedorEvrak
         evrak.type = StringTable.Text247
         sepet = New Landedor.Evrak.Belge
@@ -369,7 +369,7 @@ Public Class FiscalPrinterClient
         Dim result As String = SendRequest(JsonConvert.SerializeObject(evrak))
         Return result
     End Function
-    Public Overloads Overrides Function Render(ByVal belgeno As String, ByVal vergino As String, ByVal vtarih As String, ByVal sevrak As String, ByVal saldf As String, ByVal oevrak As String) As String
+    Public Overrides Function tip_kurumfaturatahsilat(ByVal belgeno As String, ByVal vergino As String, ByVal vtarih As String, ByVal sevrak As String, ByVal saldf As String, ByVal oevrak As String) As String
         evrak = New Landedor.Evrak.LandedorEvrak
         evrak.type = StringTable.Text247
         sepet = New Landedor.Evrak.Belge
@@ -381,7 +381,7 @@ Public Class FiscalPrinterClient
         Dim result As String = SendRequest(JsonConvert.SerializeObject(evrak))
         Return result
     End Function
-    Public Overloads Overrides Function __n537257adfe56263f50e0da3d() As String
+    Public Overrides Function evrak_aratoplam() As String
         If sepet Is Nothing Then Return StringTable.Text029
         Dim toplamodenen As Double = 0
         Dim kalan As Double = 0
@@ -392,13 +392,13 @@ Public Class FiscalPrinterClient
         Return kalan
     End Function
 
-    Public Overloads Overrides Function Extract() As String
+    Public Overrides Function evrak_belgeiptal() As String
         Return SendRequest(Landedor.OKC.str_fisiptal)
     End Function
-    Public Overloads Overrides Function Parse() As String
+    Public Overrides Function evrak_belgeodemekontrol() As String
         Return SendRequest(Landedor.OKC.str_belgedurumsorgula)
     End Function
-    Public Overloads Overrides Function Compose(ByVal hizmet As String, ByVal aciklama As String, ByVal adet As String, ByVal id As String, ByVal fiyat As String, ByVal birim As String, ByVal indirimadi As String, ByVal indirim As String, ByVal belgedurum As String) As String
+    Public Overrides Function evrak_satirsatis(ByVal hizmet As String, ByVal aciklama As String, ByVal adet As String, ByVal id As String, ByVal fiyat As String, ByVal birim As String, ByVal indirimadi As String, ByVal indirim As String, ByVal belgedurum As String) As String
 
         If sepet Is Nothing Then Return StringTable.Text256
         If evrak.type = StringTable.Text248 Then
@@ -437,13 +437,13 @@ Public Class FiscalPrinterClient
             Return StringTable.Text261
         End Try
     End Function
-    Public Overloads Overrides Function __nf4e48e664a603543865edc77() As String
+    Public Overrides Function evrak_sepetyazdir() As String
 
         Return SendRequest(JsonConvert.SerializeObject(evrak))
 
     End Function
 
-    Public Overloads Overrides Function Validate(ByVal tutar As String) As String
+    Public Overrides Function indirim_tutar(ByVal tutar As String) As String
         tutar = Val(tutar * 100)
         sepet.receiptOps.Add(New Landedor.Evrak.Indirim With {.operationType = StringTable.Text262, .amount = tutar})
         sepetindirimfiyatoran = tutar
@@ -452,7 +452,7 @@ Public Class FiscalPrinterClient
 
     End Function
 
-    Public Overloads Overrides Function Normalize(ByVal tutar As String) As String
+    Public Overrides Function indirim_yuzde(ByVal tutar As String) As String
         tutar = Val(tutar)
         sepet.receiptOps.Add(New Landedor.Evrak.Indirim With {.operationType = StringTable.Text263, .amount = tutar})
         sepetindirimfiyatoran = tutar
@@ -460,16 +460,16 @@ Public Class FiscalPrinterClient
 
         Return StringTable.Text029
     End Function
-    Public Overloads Overrides Function Wrap() As String
+    Public Overrides Function rapor_x() As String
         Return SendRequest(Landedor.OKC.str_xraporu)
     End Function
-    Public Overloads Overrides Function Describe() As String
+    Public Overrides Function rapor_z() As String
         Return SendRequest(Landedor.OKC.str_zraporu)
     End Function
-    Public Overloads Overrides Function Convert(ByVal xgoksonu As String) As String
+    Public Overrides Function rapor_gunsonu(ByVal xgoksonu As String) As String
         Return SendRequest(Landedor.OKC.str_gunsonu)
     End Function
-    Public Overloads Overrides Function Compose(ByVal belgedurum As String, ByVal belgeno As String, ByVal okcno As String, ByVal iz As String, ByVal hizmet As String, ByVal aciklama As String, ByVal indirimadi As String, ByVal indirim As String) As String
+    Public Overrides Function odeme(ByVal belgedurum As String, ByVal belgeno As String, ByVal okcno As String, ByVal iz As String, ByVal hizmet As String, ByVal aciklama As String, ByVal indirimadi As String, ByVal indirim As String) As String
         evrak = New Landedor.Evrak.LandedorEvrak
         evrak.type = StringTable.Text264
         sepet = New Landedor.Evrak.Belge
@@ -498,17 +498,17 @@ Public Class FiscalPrinterClient
         Return result
     End Function
 
-    Public Overloads Overrides Function Format(ByVal fiyat As String, ByVal hizmet As String, ByVal aciklama As String, ByVal belgedurum As String, ByVal indirimadi As String) As String
-        Return Compose(0, 0, StringTable.Text004, fiyat, hizmet, StringTable.Text004, StringTable.Text004, StringTable.Text004)
+    Public Overrides Function odeme_nakit(ByVal fiyat As String, ByVal hizmet As String, ByVal aciklama As String, ByVal belgedurum As String, ByVal indirimadi As String) As String
+        Return odeme(0, 0, StringTable.Text004, fiyat, hizmet, StringTable.Text004, StringTable.Text004, StringTable.Text004)
     End Function
-    Public Overloads Overrides Function UnsupportedInvoice(ByVal fiyat As String, ByVal belgeno As String, ByVal okcno As String, ByVal hizmet As String, ByVal aciklama As String, ByVal belgedurum As String, ByVal indirimadi As String) As String
-        Return Compose(3, belgeno, okcno, fiyat, hizmet, StringTable.Text004, StringTable.Text004, StringTable.Text004)
+    Public Overrides Function odeme_kredi(ByVal fiyat As String, ByVal belgeno As String, ByVal okcno As String, ByVal hizmet As String, ByVal aciklama As String, ByVal belgedurum As String, ByVal indirimadi As String) As String
+        Return odeme(3, belgeno, okcno, fiyat, hizmet, StringTable.Text004, StringTable.Text004, StringTable.Text004)
     End Function
-    Public Overloads Overrides Function Translate(ByVal fiyat As String, ByVal belgedurum As String, ByVal hizmet As String, ByVal aciklama As String, ByVal indirimadi As String, ByVal indirim As String) As String
-        Return Compose(belgedurum, 0, belgedurum, fiyat, hizmet, StringTable.Text004, StringTable.Text004, StringTable.Text004)
+    Public Overrides Function odeme_yemekceki(ByVal fiyat As String, ByVal belgedurum As String, ByVal hizmet As String, ByVal aciklama As String, ByVal indirimadi As String, ByVal indirim As String) As String
+        Return odeme(belgedurum, 0, belgedurum, fiyat, hizmet, StringTable.Text004, StringTable.Text004, StringTable.Text004)
 
     End Function
-    Public Overloads Overrides Function Fetch() As String
+    Public Overrides Function programlama_kdvlistesi() As String
         Dim deger As String
         Try
 
@@ -522,7 +522,7 @@ Public Class FiscalPrinterClient
         End Try
         Return deger
     End Function
-    Public Overrides Function Store() As String
+    Public Overrides Function programlama_departmanlistesi() As String
         Dim departmanlar As String = SendRequest(Landedor.OKC.str_departmanal)
         Dim sonuc As String = StringTable.Text269
         Dim i As Integer = 0
@@ -539,7 +539,7 @@ Public Class FiscalPrinterClient
         Program.ShowStatusAsync(sonuc)
         Return sonuc
     End Function
-    Public Overloads Overrides Function Compose(ByVal okcno As String, ByVal belgeno As String, ByVal aciklama As String, ByVal iz As String, ByVal hizmet As String, ByVal ddz As String) As String
+    Public Overrides Function tip_tahsilat(ByVal okcno As String, ByVal belgeno As String, ByVal aciklama As String, ByVal iz As String, ByVal hizmet As String, ByVal ddz As String) As String
         evrak = New Landedor.Evrak.LandedorEvrak
         evrak.type = StringTable.Text247
 

@@ -37,19 +37,19 @@ Module Program
             ShowStatusAsync(StringTable.Text141 & args(0))
             If args(0) = StringTable.Text142 Then
                 yazarkasa = New FiscalPrinterClient()
-                Application.Run(My.Forms.ServiceForm)
+                Application.Run(My.Forms.Frm_Ana)
             Else
-                Application.Run(My.Forms.MainForm)
+                Application.Run(My.Forms.Frm_Gmp3Test)
             End If
         Catch ex As Exception
-            Application.Run(My.Forms.MainForm)
+            Application.Run(My.Forms.Frm_Gmp3Test)
         End Try
 
     End Sub
     Sub ShowStatusAsync(ByVal mesaj As String)
         Dim writer As New LogWriter
         writer.Message = mesaj
-        My.Forms.MainForm.StatusLabel.Text = writer.Message
+        My.Forms.Frm_Gmp3Test.lbl_sonuc.Text = writer.Message
         Dim t As New Thread(AddressOf writer.WriteLog)
         t.Start()
     End Sub
@@ -301,175 +301,175 @@ detry:
                 okcbaglanti_adres = mesaj(1)
                 okcbaglanti_serino = mesaj(2)
                 yoneticisifre = mesaj(4)
-                result = yazarkasa.Compose(mesaj(0), mesaj(1), mesaj(2), mesaj(3).ToLower, mesaj(4))
+                result = yazarkasa.yazarkasabagla(mesaj(0), mesaj(1), mesaj(2), mesaj(3).ToLower, mesaj(4))
 
             ElseIf baslikOzeti = StringTable.Text151 Then
-                result = yazarkasa.Compose(mesaj(0))
+                result = yazarkasa.yazarkasakapat(mesaj(0))
 
             ElseIf baslikOzeti = StringTable.Text152 Then
-                result = yazarkasa.Compose()
+                result = yazarkasa.yazarkasabilgial()
 
             ElseIf baslikOzeti = StringTable.Text153 Then
-                result = yazarkasa.Render()
+                result = yazarkasa.cekmeceac()
             ElseIf baslikOzeti = StringTable.Text154 Then
-                result = yazarkasa.Translate(mesaj(0))
+                result = yazarkasa.okcmesaj(mesaj(0))
             ElseIf baslikOzeti = StringTable.Text155 Then
-                result = yazarkasa.Translate()
+                result = yazarkasa.getzno()
 
             ElseIf baslikOzeti = StringTable.Text156 Then
-                result = yazarkasa.Compose(mesaj(0), mesaj(1), mesaj(2))
+                result = yazarkasa.fiskopyasi(mesaj(0), mesaj(1), mesaj(2))
 
             ElseIf baslikOzeti = StringTable.Text157 Then
-                result = yazarkasa.Encode()
+                result = yazarkasa.getfisno()
             ElseIf baslikOzeti = StringTable.Text158 Then
-                result = yazarkasa.Label()
+                result = yazarkasa.programlama_fislimit()
             ElseIf baslikOzeti = StringTable.Text159 Then
-                result = yazarkasa.Identify()
+                result = yazarkasa.programlama_fisbaslik()
             ElseIf baslikOzeti = StringTable.Text160 Then
-                result = yazarkasa.Validate()
+                result = yazarkasa.tip_fis()
             ElseIf baslikOzeti = StringTable.Text161 Then
-                result = yazarkasa.Compose(mesaj(0), mesaj(1), mesaj(2), mesaj(3))
+                result = yazarkasa.tip_irsaliye(mesaj(0), mesaj(1), mesaj(2), mesaj(3))
             ElseIf baslikOzeti = StringTable.Text162 Then
-                result = yazarkasa.Render(mesaj(0), mesaj(1), mesaj(2), mesaj(3), mesaj(4))
+                result = yazarkasa.tip_fatura(mesaj(0), mesaj(1), mesaj(2), mesaj(3), mesaj(4))
             ElseIf baslikOzeti = StringTable.Text163 Then
-                result = yazarkasa.Translate(mesaj(0), mesaj(1), mesaj(2), mesaj(3), mesaj(4))
+                result = yazarkasa.tip_efatura(mesaj(0), mesaj(1), mesaj(2), mesaj(3), mesaj(4))
             ElseIf baslikOzeti = StringTable.Text164 Then
-                result = yazarkasa.Encode(mesaj(0), mesaj(1), mesaj(2), mesaj(3), mesaj(4))
+                result = yazarkasa.tip_earsiv(mesaj(0), mesaj(1), mesaj(2), mesaj(3), mesaj(4))
 
             ElseIf baslikOzeti = StringTable.Text165 Then
-                result = yazarkasa.Compose(mesaj(0), mesaj(1), mesaj(2), mesaj(3), mesaj(4), mesaj(5))
+                result = yazarkasa.tip_tahsilat(mesaj(0), mesaj(1), mesaj(2), mesaj(3), mesaj(4), mesaj(5))
 
             ElseIf baslikOzeti = StringTable.Text166 Then
-                result = yazarkasa.Render(mesaj(0), mesaj(1), Replace(mesaj(2), StringTable.Text096, StringTable.Text095))
+                result = yazarkasa.tip_avansmakbuzu(mesaj(0), mesaj(1), Replace(mesaj(2), StringTable.Text096, StringTable.Text095))
 
             ElseIf baslikOzeti = StringTable.Text167 Then
-                result = yazarkasa.Convert()
+                result = yazarkasa.tip_yemekfisi()
 
             ElseIf baslikOzeti = StringTable.Text168 Then
-                result = yazarkasa.Normalize()
+                result = yazarkasa.tip_giderpusulasi()
 
 
             ElseIf baslikOzeti = StringTable.Text169 Then
-                result = yazarkasa.Render(mesaj(0), mesaj(1), Replace(mesaj(2), StringTable.Text096, StringTable.Text095), mesaj(3), mesaj(4), mesaj(5))
+                result = yazarkasa.tip_kurumfaturatahsilat(mesaj(0), mesaj(1), Replace(mesaj(2), StringTable.Text096, StringTable.Text095), mesaj(3), mesaj(4), mesaj(5))
 
             ElseIf baslikOzeti = StringTable.Text170 Then
-                result = yazarkasa.Encode(Replace(mesaj(0), StringTable.Text096, StringTable.Text095))
+                result = yazarkasa.tip_kasagiris(Replace(mesaj(0), StringTable.Text096, StringTable.Text095))
             ElseIf baslikOzeti = StringTable.Text171 Then
-                result = yazarkasa.Decode(Replace(mesaj(0), StringTable.Text096, StringTable.Text095))
+                result = yazarkasa.tip_kasacikis(Replace(mesaj(0), StringTable.Text096, StringTable.Text095))
 
             ElseIf baslikOzeti = StringTable.Text172 Then
-                result = yazarkasa.Compose(mesaj(0), StringTable.Text004, Replace(mesaj(2), StringTable.Text096, StringTable.Text095), mesaj(3), Replace(mesaj(4), StringTable.Text096, StringTable.Text095), mesaj(5), mesaj(6), Replace(mesaj(7), StringTable.Text096, StringTable.Text095), mesaj(8))
+                result = yazarkasa.evrak_satirsatis(mesaj(0), StringTable.Text004, Replace(mesaj(2), StringTable.Text096, StringTable.Text095), mesaj(3), Replace(mesaj(4), StringTable.Text096, StringTable.Text095), mesaj(5), mesaj(6), Replace(mesaj(7), StringTable.Text096, StringTable.Text095), mesaj(8))
             ElseIf baslikOzeti = StringTable.Text173 Then
-                result = yazarkasa.Compose(mesaj(0), StringTable.Text004, Replace(mesaj(2), StringTable.Text096, StringTable.Text095), mesaj(3), Replace(mesaj(4), StringTable.Text096, StringTable.Text095), mesaj(5), mesaj(6))
+                result = yazarkasa.evrak_satirsatiskdv(mesaj(0), StringTable.Text004, Replace(mesaj(2), StringTable.Text096, StringTable.Text095), mesaj(3), Replace(mesaj(4), StringTable.Text096, StringTable.Text095), mesaj(5), mesaj(6))
             ElseIf baslikOzeti = StringTable.Text174 Then
-                result = yazarkasa.SendCurrentDocument()
+                result = yazarkasa.evrak_sepetyazdir()
             ElseIf baslikOzeti = StringTable.Text175 Then
-                result = yazarkasa.Submit()
+                result = yazarkasa.evrak_belgekapat()
             ElseIf baslikOzeti = StringTable.Text176 Then
-                result = yazarkasa.Extract()
+                result = yazarkasa.evrak_belgeiptal()
             ElseIf baslikOzeti = StringTable.Text177 Then
-                result = yazarkasa.Parse()
+                result = yazarkasa.evrak_belgeodemekontrol()
             ElseIf baslikOzeti = StringTable.Text178 Then
-                result = yazarkasa.Resolve()
+                result = yazarkasa.evrak_aratoplam()
             ElseIf baslikOzeti = StringTable.Text179 Then
-                result = yazarkasa.Format(mesaj(0))
+                result = yazarkasa.evrak_satiriptal(mesaj(0))
             ElseIf baslikOzeti = StringTable.Text180 Then
-                result = yazarkasa.Translate(mesaj(0), mesaj(1))
+                result = yazarkasa.indirim_satir_yuzde(mesaj(0), mesaj(1))
             ElseIf baslikOzeti = StringTable.Text181 Then
-                result = yazarkasa.Normalize(mesaj(0))
+                result = yazarkasa.indirim_yuzde(mesaj(0))
             ElseIf baslikOzeti = StringTable.Text182 Then
-                result = yazarkasa.Encode(Replace(mesaj(0), StringTable.Text096, StringTable.Text095), mesaj(1))
+                result = yazarkasa.indirim_satir_tutar(Replace(mesaj(0), StringTable.Text096, StringTable.Text095), mesaj(1))
 
 
             ElseIf baslikOzeti = StringTable.Text183 Then
-                result = yazarkasa.Validate(Replace(mesaj(0), StringTable.Text096, StringTable.Text095))
+                result = yazarkasa.indirim_tutar(Replace(mesaj(0), StringTable.Text096, StringTable.Text095))
 
 
             ElseIf baslikOzeti = StringTable.Text184 Then
-                result = yazarkasa.Resolve(mesaj(0))
+                result = yazarkasa.odeme_iptal(mesaj(0))
 
 
             ElseIf baslikOzeti = StringTable.Text185 Then
-                result = yazarkasa.Format(Replace(mesaj(0), StringTable.Text096, StringTable.Text095), mesaj(1), mesaj(2), mesaj(3), mesaj(4)) 'tektip_toplu
+                result = yazarkasa.odeme_nakit(Replace(mesaj(0), StringTable.Text096, StringTable.Text095), mesaj(1), mesaj(2), mesaj(3), mesaj(4)) 'tektip_toplu
 
             ElseIf baslikOzeti = StringTable.Text186 Then
-                result = yazarkasa.Compose(mesaj(0), 0, 0, Replace(mesaj(1), StringTable.Text096, StringTable.Text095), mesaj(2), mesaj(3), mesaj(4), mesaj(5))
+                result = yazarkasa.odeme(mesaj(0), 0, 0, Replace(mesaj(1), StringTable.Text096, StringTable.Text095), mesaj(2), mesaj(3), mesaj(4), mesaj(5))
 
             ElseIf baslikOzeti = StringTable.Text187 Then
-                result = yazarkasa.UnsupportedInvoice(Replace(mesaj(0), StringTable.Text096, StringTable.Text095), mesaj(1), mesaj(2), mesaj(3), mesaj(4), mesaj(5), mesaj(6))
+                result = yazarkasa.odeme_kredi(Replace(mesaj(0), StringTable.Text096, StringTable.Text095), mesaj(1), mesaj(2), mesaj(3), mesaj(4), mesaj(5), mesaj(6))
 
             ElseIf baslikOzeti = StringTable.Text188 Then
-                result = yazarkasa.Translate(Replace(mesaj(0), StringTable.Text096, StringTable.Text095), mesaj(1), mesaj(2), mesaj(3), mesaj(4), mesaj(5))
+                result = yazarkasa.odeme_yemekceki(Replace(mesaj(0), StringTable.Text096, StringTable.Text095), mesaj(1), mesaj(2), mesaj(3), mesaj(4), mesaj(5))
 
             ElseIf baslikOzeti = StringTable.Text189 Then
-                result = yazarkasa.Parse(Replace(mesaj(0), StringTable.Text096, StringTable.Text095), mesaj(1), mesaj(2), mesaj(3), mesaj(4))
+                result = yazarkasa.odeme_kapora(Replace(mesaj(0), StringTable.Text096, StringTable.Text095), mesaj(1), mesaj(2), mesaj(3), mesaj(4))
 
 
             ElseIf baslikOzeti = StringTable.Text190 Then
-                result = yazarkasa.SendRequestUnsupported(Replace(mesaj(0), StringTable.Text096, StringTable.Text095), mesaj(1), mesaj(2), mesaj(3), mesaj(4))
+                result = yazarkasa.odeme_carihesap(Replace(mesaj(0), StringTable.Text096, StringTable.Text095), mesaj(1), mesaj(2), mesaj(3), mesaj(4))
 
             ElseIf baslikOzeti = StringTable.Text191 Then
-                result = yazarkasa.Convert(Replace(mesaj(0), StringTable.Text096, StringTable.Text095), mesaj(1), mesaj(2), mesaj(3), mesaj(4))
+                result = yazarkasa.odeme_giderpusulasi(Replace(mesaj(0), StringTable.Text096, StringTable.Text095), mesaj(1), mesaj(2), mesaj(3), mesaj(4))
             ElseIf baslikOzeti = StringTable.Text192 Then
-                result = yazarkasa.Resolve(Replace(mesaj(0), StringTable.Text096, StringTable.Text095), mesaj(1), mesaj(2), mesaj(3), mesaj(4))
+                result = yazarkasa.odeme_ikram(Replace(mesaj(0), StringTable.Text096, StringTable.Text095), mesaj(1), mesaj(2), mesaj(3), mesaj(4))
 
 
             ElseIf baslikOzeti = StringTable.Text193 Then
-                result = yazarkasa.Normalize(Replace(mesaj(0), StringTable.Text096, StringTable.Text095), mesaj(1), mesaj(2), mesaj(3), mesaj(4))
+                result = yazarkasa.odeme_mobil(Replace(mesaj(0), StringTable.Text096, StringTable.Text095), mesaj(1), mesaj(2), mesaj(3), mesaj(4))
 
             ElseIf baslikOzeti = StringTable.Text194 Then
-                result = yazarkasa.Extract(Replace(mesaj(0), StringTable.Text096, StringTable.Text095), mesaj(1), mesaj(2), mesaj(3), mesaj(4))
+                result = yazarkasa.odeme_odemesiz(Replace(mesaj(0), StringTable.Text096, StringTable.Text095), mesaj(1), mesaj(2), mesaj(3), mesaj(4))
             ElseIf baslikOzeti = StringTable.Text195 Then
-                result = yazarkasa.Validate(Replace(mesaj(0), StringTable.Text096, StringTable.Text095), mesaj(1), mesaj(2), mesaj(3), mesaj(4))
+                result = yazarkasa.odeme_puan(Replace(mesaj(0), StringTable.Text096, StringTable.Text095), mesaj(1), mesaj(2), mesaj(3), mesaj(4))
             ElseIf baslikOzeti = StringTable.Text196 Then
-                result = yazarkasa.Wrap(Replace(mesaj(0), StringTable.Text096, StringTable.Text095), mesaj(1), mesaj(2), mesaj(3), mesaj(4))
+                result = yazarkasa.odeme_hediyeceki(Replace(mesaj(0), StringTable.Text096, StringTable.Text095), mesaj(1), mesaj(2), mesaj(3), mesaj(4))
 
             ElseIf baslikOzeti = StringTable.Text197 Then
-                result = yazarkasa.Submit(Replace(mesaj(0), StringTable.Text096, StringTable.Text095), mesaj(1), mesaj(2), mesaj(3), mesaj(4))
+                result = yazarkasa.odeme_bankatransferi(Replace(mesaj(0), StringTable.Text096, StringTable.Text095), mesaj(1), mesaj(2), mesaj(3), mesaj(4))
 
             ElseIf baslikOzeti = StringTable.Text198 Then
-                result = yazarkasa.Wrap()
+                result = yazarkasa.rapor_x()
 
             ElseIf baslikOzeti = StringTable.Text199 Then
-                result = yazarkasa.Describe()
+                result = yazarkasa.rapor_z()
 
             ElseIf baslikOzeti = StringTable.Text200 Then
-                result = yazarkasa.Summarize()
+                result = yazarkasa.rapor_ekudetay()
             ElseIf baslikOzeti = StringTable.Text201 Then
-                result = yazarkasa.Convert(mesaj(0))
+                result = yazarkasa.rapor_gunsonu(mesaj(0))
             ElseIf baslikOzeti = StringTable.Text202 Then
-                result = yazarkasa.Decode(mesaj(0), mesaj(1), mesaj(2), mesaj(3), mesaj(4))
+                result = yazarkasa.rapor_ekubelgeokumazno(mesaj(0), mesaj(1), mesaj(2), mesaj(3), mesaj(4))
             ElseIf baslikOzeti = StringTable.Text203 Then
-                result = yazarkasa.Encode(mesaj(0), mesaj(1), mesaj(2))
+                result = yazarkasa.rapor_ekubelgeokumafisno(mesaj(0), mesaj(1), mesaj(2))
             ElseIf baslikOzeti = StringTable.Text204 Then
-                result = yazarkasa.Format(mesaj(0), mesaj(1))
+                result = yazarkasa.rapor_malibellekraporuz(mesaj(0), mesaj(1))
             ElseIf baslikOzeti = StringTable.Text205 Then
-                result = yazarkasa.Decode(mesaj(0), mesaj(1))
+                result = yazarkasa.rapor_malibellekraporutarih(mesaj(0), mesaj(1))
             ElseIf baslikOzeti = StringTable.Text206 Then
-                result = yazarkasa.Translate(mesaj(0), mesaj(1), mesaj(2))
+                result = yazarkasa.rapor_ekubelgeokumadonemsel(mesaj(0), mesaj(1), mesaj(2))
             ElseIf baslikOzeti = StringTable.Text207 Then
-                result = yazarkasa.Submit(mesaj(0))
+                result = yazarkasa.programlama_doviz(mesaj(0))
             ElseIf baslikOzeti = StringTable.Text208 Then
-                result = yazarkasa.Render(mesaj(0), mesaj(1), mesaj(2), mesaj(3))
+                result = yazarkasa.programlama_dovizyaz(mesaj(0), mesaj(1), mesaj(2), mesaj(3))
             ElseIf baslikOzeti = StringTable.Text209 Then
-                result = yazarkasa.Extract(mesaj(0))
+                result = yazarkasa.programlama_fislimityaz(mesaj(0))
 
             ElseIf baslikOzeti = StringTable.Text210 Then
-                result = yazarkasa.Compose(mesaj(0), mesaj(1), mesaj(2), mesaj(3), mesaj(4), mesaj(5), mesaj(6), mesaj(7), mesaj(8), mesaj(9))
+                result = yazarkasa.programlama_fisbaslikyaz(mesaj(0), mesaj(1), mesaj(2), mesaj(3), mesaj(4), mesaj(5), mesaj(6), mesaj(7), mesaj(8), mesaj(9))
             ElseIf baslikOzeti = StringTable.Text211 Then
-                result = yazarkasa.Prepare()
+                result = yazarkasa.programlama_bankalistesi()
             ElseIf baslikOzeti = StringTable.Text212 Then
-                result = yazarkasa.Finish()
+                result = yazarkasa.programlama_yemekcekilistesi()
             ElseIf baslikOzeti = StringTable.Text213 Then
-                result = yazarkasa.Fetch()
+                result = yazarkasa.programlama_kdvlistesi()
             ElseIf baslikOzeti = StringTable.Text214 Then
-                result = yazarkasa.Store()
+                result = yazarkasa.programlama_departmanlistesi()
             ElseIf baslikOzeti = StringTable.Text215 Then
-                result = yazarkasa.Parse(mesaj(0))
+                result = yazarkasa.programlama_departmanyaz(mesaj(0))
             ElseIf baslikOzeti = StringTable.Text216 Then
-                result = yazarkasa.Compose(mesaj(0), mesaj(1)).ToString
+                result = yazarkasa.kasiyerlogin(mesaj(0), mesaj(1)).ToString
             ElseIf baslikOzeti = StringTable.Text217 Then
-                result = yazarkasa.Decode()
+                result = yazarkasa.kasiyerlogout()
             Else
                 result = StringTable.Text218 & baslikOzeti
             End If
@@ -488,16 +488,16 @@ detry:
                 Return nullEx.Message
             End If
             yenidendenendi = True
-            yazarkasa.Compose(okcbaglanti_serino)
-            yazarkasa.Compose(okcbaglanti_tip, okcbaglanti_adres, okcbaglanti_serino, 0, yoneticisifre)
+            yazarkasa.yazarkasakapat(okcbaglanti_serino)
+            yazarkasa.yazarkasabagla(okcbaglanti_tip, okcbaglanti_adres, okcbaglanti_serino, 0, yoneticisifre)
 
             GoTo detry
 
         Catch ex As Exception
 
             If ex.Message = StringTable.Text223 Or ex.Message = StringTable.Text224 Then
-                yazarkasa.Compose(okcbaglanti_serino)
-                yazarkasa.Compose(okcbaglanti_tip, okcbaglanti_adres, okcbaglanti_serino, 0, yoneticisifre)
+                yazarkasa.yazarkasakapat(okcbaglanti_serino)
+                yazarkasa.yazarkasabagla(okcbaglanti_tip, okcbaglanti_adres, okcbaglanti_serino, 0, yoneticisifre)
 
                 GoTo detry
             End If
