@@ -33,11 +33,11 @@ Public Class FiscalPrinterClient
         End Try
         RecieveAsync().Wait()
         If sonuc.status = StringTable.Text221 Then
-            If cmd.ToString = Landedor.OKC.str_departmanal.ToString Then
+            If cmd = Landedor.OKC.str_departmanal Then
                 Return JsonConvert.SerializeObject(sonuc)
-            ElseIf cmd.ToString = Landedor.OKC.str_kdval.ToString Then
+            ElseIf cmd = Landedor.OKC.str_kdval Then
                 Return JsonConvert.SerializeObject(sonuc.data)
-            ElseIf cmd.ToString = Landedor.OKC.str_pair.ToString Then ' kdvlerini çekiyor ve verileri bölüyor 
+            ElseIf cmd = Landedor.OKC.str_pair Then ' kdvlerini çekiyor ve verileri bölüyor 
                 Try
 
                     Dim x_data As Newtonsoft.Json.Linq.JObject = sonuc.data
@@ -50,7 +50,6 @@ Public Class FiscalPrinterClient
                     Dim rootcert As New System.Security.Cryptography.X509Certificates.X509Certificate2(System.Convert.FromBase64String(cert_root))
                     Dim certStore As New System.Security.Cryptography.X509Certificates.X509Store(StringTable.Text233, System.Security.Cryptography.X509Certificates.StoreLocation.CurrentUser)
                     certStore.Open(System.Security.Cryptography.X509Certificates.OpenFlags.ReadWrite)
-                    Dim cearray2 = certStore.Certificates
                     Dim cearray As System.Security.Cryptography.X509Certificates.X509Certificate2Collection = certStore.Certificates.Find(System.Security.Cryptography.X509Certificates.X509FindType.FindBySubjectName, StringTable.Text234, False)
                     If cearray.Count = 0 Then certStore.Add(rootcert)
                     certStore.Close()
@@ -59,7 +58,7 @@ Public Class FiscalPrinterClient
                     Return ex.ToString
                 End Try
                 Return StringTable.Text029
-            ElseIf cmd.ToString = Landedor.OKC.str_kasiyerlisteal.ToString Then
+            ElseIf cmd = Landedor.OKC.str_kasiyerlisteal Then
                 Dim x_data As Newtonsoft.Json.Linq.JArray = sonuc.data
                 Dim data_okclist As String = x_data.ToString.Replace(StringTable.Text228, StringTable.Text004).Replace(StringTable.Text109, StringTable.Text004)
                 Dim okcresult = JsonConvert.DeserializeObject(Of Landedor.Response_Kasiyer())(data_okclist)
@@ -69,7 +68,7 @@ Public Class FiscalPrinterClient
                 Next
                 Program.ShowStatusAsync(result)
                 Return result
-            ElseIf cmd.ToString = Landedor.OKC.str_belgedurumsorgula.ToString Then
+            ElseIf cmd = Landedor.OKC.str_belgedurumsorgula Then
                 Dim x_data As Newtonsoft.Json.Linq.JObject = sonuc.data
                 Dim data_okclist As String = x_data.ToString.Replace(StringTable.Text228, StringTable.Text004).Replace(StringTable.Text109, StringTable.Text004)
                 Try
@@ -80,7 +79,7 @@ Public Class FiscalPrinterClient
                 Catch ex As Exception
                     Return ex.Message
                 End Try
-            ElseIf cmd.ToString = Landedor.OKC.str_aratoplam.ToString Then
+            ElseIf cmd = Landedor.OKC.str_aratoplam Then
                 Dim x_data As Newtonsoft.Json.Linq.JObject = sonuc.data
                 Dim data_okclist As String = x_data.ToString.Replace(StringTable.Text228, StringTable.Text004).Replace(StringTable.Text109, StringTable.Text004)
                 Try

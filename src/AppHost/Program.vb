@@ -115,7 +115,6 @@ Module Program
         If lastIndex > buf.Length Then Return 0
 
         Dim crc As UInt16 = 0
-        Dim tmp As Byte() ' tmp elimizde high low olarak tutan dizi.
         For i As Integer = pos To lastIndex - 1
 
             crc = CUShort(crc Xor buf(i))
@@ -135,9 +134,6 @@ Module Program
 
         Next
 
-        tmp = BitConverter.GetBytes(crc)
-
-        Array.Reverse(tmp)
 
 
         Return crc
@@ -178,7 +174,6 @@ Module Program
 
             Dim utfBytes As Byte() = utf8.GetBytes(text)
             Dim isoBytes As Byte() = Encoding.Convert(utf8, iso, utfBytes)
-            Dim msg As String = iso.GetString(isoBytes)
 
             Return isoBytes
 

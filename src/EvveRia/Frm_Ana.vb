@@ -11,7 +11,7 @@ Public Class Frm_Ana
 
     Dim data As String = Nothing
     Dim bytes As Byte() = New Byte(1023) {}
-    Dim localEndPoint As IPEndPoint = New IPEndPoint(IPAddress.Loopback, 11000)
+    Dim localEndPoint As IPEndPoint = New IPEndPoint(IPAddress.Loopback, tcp_port)
     Dim listener As Socket = New Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
     Private Sub Frm_Ana_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
         End

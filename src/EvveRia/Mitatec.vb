@@ -179,8 +179,6 @@ Public Module Mitatec
             Next
         Next
 
-        Dim returnBytes As Byte() = System.BitConverter.GetBytes(uaCrc16)
-        Array.Reverse(returnBytes)
         Return uaCrc16
     End Function
     ''' <summary>
@@ -238,7 +236,6 @@ Public Module Mitatec
             Dim utf8 = System.Text.Encoding.UTF8
             Dim unicodeBytes = utf8.GetBytes(value)
             Dim asciiBytes = System.Text.Encoding.Convert(utf8, iso8859, unicodeBytes)
-            Dim turkceStr = iso8859.GetString(asciiBytes)
             Return asciiBytes
 
         End If
@@ -334,7 +331,6 @@ Public Module Mitatec
     ''' </summary>
     Public Function VeriGonder(gonderilecekveri)
 
-        Dim data As [String]
         ' Receive the response from the remote device.
         Dim bytes As Byte() = New Byte(1023) {}
         Dim bytesReceived As Integer
@@ -625,18 +621,18 @@ basla:
             yazarkasa.yazarkasakapat(okcbaglanti_serino)
             yazarkasa.yazarkasabagla(okcbaglanti_tip, okcbaglanti_adres, okcbaglanti_serino, 0, yoneticisifre)
             GoTo basla
-        Catch evvv As Exception
+        Catch ex As Exception
 
             ' These are Windows socket error texts in Turkish, matched word for word. Only these
             ' two messages trigger a reconnect and retry. Any other message, including the same
             ' error worded in another UI language, is logged and returned as the result.
-            If evvv.Message = "Varolan bir bağlantı uzaktaki bir ana bilgisayar tarafından zorla kapatıldı" Or evvv.Message = "Kurulan bir bağlantı, ana makinenizdeki yazılım tarafından iptal edildi" Then
+            If ex.Message = "Varolan bir bağlantı uzaktaki bir ana bilgisayar tarafından zorla kapatıldı" Or ex.Message = "Kurulan bir bağlantı, ana makinenizdeki yazılım tarafından iptal edildi" Then
                 yazarkasa.yazarkasakapat(okcbaglanti_serino)
                 yazarkasa.yazarkasabagla(okcbaglanti_tip, okcbaglanti_adres, okcbaglanti_serino, 0, yoneticisifre)
                 GoTo basla
             Else
-                logla("OKC Sonuc==> " & evvv.Message)
-                Return evvv.Message
+                logla("OKC Sonuc==> " & ex.Message)
+                Return ex.Message
             End If
         End Try
     End Function

@@ -43,11 +43,11 @@ Public Class OKC_Landedor
 
         _sonucver().Wait()
         If sonuc.status = "success" Then
-            If islemim.ToString = str_departmanal.ToString Then
+            If islemim = str_departmanal Then
                 Return JsonConvert.SerializeObject(sonuc)
-            ElseIf islemim.ToString = str_kdval.ToString Then
+            ElseIf islemim = str_kdval Then
                 Return JsonConvert.SerializeObject(sonuc.data)
-            ElseIf islemim.ToString = str_pair.ToString Then
+            ElseIf islemim = str_pair Then
                 Try
                     Dim j As JObject = sonuc.data
                     Dim str As String = j.ToString
@@ -63,7 +63,6 @@ Public Class OKC_Landedor
                     Dim rootCertificate As New X509Certificate2(Convert.FromBase64String(base64))
                     Dim store As New X509Store("Root", StoreLocation.CurrentUser)
                     store.Open(OpenFlags.ReadWrite)
-                    Dim isCertInstalled = store.Certificates
                     Dim installedCerts = store.Certificates.Find(X509FindType.FindBySubjectName, "eData ECR Root CA", False)
                     If installedCerts.Count = 0 Then
                         store.Add(rootCertificate)
@@ -73,7 +72,7 @@ Public Class OKC_Landedor
                     Return ex.ToString
                 End Try
                 Return "0"
-            ElseIf islemim.ToString = str_kasiyerlisteal.ToString Then
+            ElseIf islemim = str_kasiyerlisteal Then
 
                 Dim j As JArray = sonuc.data
                 Dim str As String = j.ToString
@@ -85,7 +84,7 @@ Public Class OKC_Landedor
                 Next
                 logla(sonuckasiyer)
                 Return sonuckasiyer
-            ElseIf islemim.ToString = str_belgedurumsorgula.ToString Then
+            ElseIf islemim = str_belgedurumsorgula Then
                 Dim j As JObject = sonuc.data
                 Dim str As String = j.ToString
                 str = str.Replace(vbCrLf, "")
@@ -98,7 +97,7 @@ Public Class OKC_Landedor
                 Catch ex As Exception
                     Return ex.Message
                 End Try
-            ElseIf islemim.ToString = str_aratoplam.ToString Then
+            ElseIf islemim = str_aratoplam Then
                 Dim j As JObject = sonuc.data
                 Dim str As String = j.ToString
                 str = str.Replace(vbCrLf, "")
